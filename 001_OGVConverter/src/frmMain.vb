@@ -162,5 +162,15 @@ Public Class frmMain
         Convert.Cancel = True
     End Sub
 
+    Private Sub tsbConvert_Click(sender As Object, e As EventArgs)
+        If String.IsNullOrEmpty(txtInputFile.Text) OrElse String.IsNullOrEmpty(txtOutputFolder.Text) Then Exit Sub
+        Dim InputFile As String = txtInputFile.Text, OutputFolder As String = txtOutputFolder.Text, Type As FileConvert.Convert_Type = ConvertType
+        Dim tHread As New Threading.Thread(Sub() Convert.ConvertFile(InputFile, OutputFolder, Type))
+        With tHread
+            .IsBackground = True
+            .Start()
+        End With
+    End Sub
+
     Private Delegate Sub _Convert_StatusChanged(ByVal Sender As FileConvert, ByVal Status As FileConvert.Status, ByVal Kbs As String)
 End Class
