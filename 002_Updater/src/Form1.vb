@@ -32,7 +32,7 @@ Public Class Form1
                     lblStatus.Text = "Downloading the latest update..."
                 Case FileDownload.StatusID.COMPLETED
                     lblStatus.Text = "Successfully downloaded the update."
-                    Dim DL As String = String.Format("{0}\{1}.exe", Application.StartupPath, "OGV Converter")
+                    Dim DL As String = String.Format("{0}/{1}.exe", Application.StartupPath, "OGV Converter")
                     If File.Exists(DL) Then File.Delete(DL)
                     Rename(Sender.FullOutputPath, DL)
                     Process.Start(DL)
