@@ -17,7 +17,8 @@ Public Class frmSettings
                 Process.Start(Path.Combine(Application.StartupPath, "Updater.exe"))
                 Main.Close()
             End If
-        Else
+        ElseIf Not IsNothing(Update.LatestVersion) Then
+            ' A failed check has already told the user and exited, leaving LatestVersion Nothing.
             MessageBox.Show("You are using the latest version.", "No Update", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
