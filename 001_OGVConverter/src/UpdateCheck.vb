@@ -54,11 +54,13 @@ Public Class UpdateCheck
 				If (Not IsNothing(VersionCheck.Error)) Then
 					MessageBox.Show("There was a problem while connecting to the update server.", "Update Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 					Application.Exit()
+					Exit Sub
 				End If
 				' This only requires VersionFormat to appear somewhere in the response.
 				If (Not VersionCheck.Html.Contains(VersionFormat)) Then
 					MessageBox.Show("Unable to find a valid version format.", "Update Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 					Application.Exit()
+					Exit Sub
 				End If
 				_LatestVersion = VersionCheck.Html
 				' Any difference counts as an update, not just a newer version. The whole response

@@ -46,10 +46,9 @@ Public Class frmMain
         If Not String.IsNullOrEmpty(FilePath) Then
             txtInputFile.Text = FilePath
             Dim Ext As String = Path.GetExtension(FilePath)
-            ' The extension includes the dot, e.g. ".ogv", and Contains is case-sensitive, so
-            ' ".OGV" takes the first branch. Non-Ogg input gets only the OGV target; Ogg input
-            ' gets every other format.
-            If Not Ext.Contains("ogv") Then
+            ' The extension includes the dot, e.g. ".ogv", in any case. Non-Ogg input gets only
+            ' the OGV target; Ogg input gets every other format.
+            If Not Ext.ToLower.Contains("ogv") Then
                 PopulateFormats(True)
             Else
                 PopulateFormats(False)
@@ -104,8 +103,6 @@ Public Class frmMain
             [Invoke](New _Convert_StatusChanged(AddressOf Convert_StatusChanged), Sender, Status, Kbs)
         Else
 
-            ' Error and Canceled only change the label; the buttons keep the state the Converting
-            ' case set.
             Select Case Status
                 Case FileConvert.Status.Converting
                     tsbConvert.Enabled = False
@@ -117,8 +114,12 @@ Public Class frmMain
                     tsbCancel.Enabled = False
                 Case FileConvert.Status.[Error]
                     lblStatus.Text = "Failed to convert your file."
+                    tsbConvert.Enabled = True
+                    tsbCancel.Enabled = False
                 Case FileConvert.Status.Canceled
                     lblStatus.Text = "Your conversion has been canceled."
+                    tsbConvert.Enabled = True
+                    tsbCancel.Enabled = False
             End Select
 
         End If

@@ -43,7 +43,7 @@ Public Class FileDownload
     End Sub
 
     Public Function GetFileType(ByVal ContentType As String) As String
-        Return Split(ContentType, "/")(1)
+        Return Text.RegularExpressions.Regex.Replace(Split(Split(ContentType, ";")(0), "/")(1), "[^\w.+-]", "")
     End Function
 
     Public Sub Download()
@@ -110,7 +110,7 @@ Public Class FileDownload
                     End While
                     FStream.Close()
                     Response.Close()
-                    If Bcount >= ContentLength Then RaiseEvent Status(Me, StatusID.COMPLETED)
+                    If Not BloadCanceled AndAlso Bcount >= ContentLength Then RaiseEvent Status(Me, StatusID.COMPLETED)
                     If BloadCanceled Then File.Delete(FullOutputPath)
 
                 End Using
@@ -121,8 +121,12 @@ Public Class FileDownload
             End Using
         Catch ex As WebException
             Debug.Print(ex.ToString)
+            Active = False
+            RaiseEvent Status(Me, StatusID.FAILED)
         Catch ex As Exception
             Debug.Print(ex.Message)
+            Active = False
+            RaiseEvent Status(Me, StatusID.FAILED)
         End Try
     End Sub
 

@@ -58,6 +58,7 @@ Public Class Form1
                 If Not IsNothing(mResponse.Error) Then
                     MessageBox.Show("Failed to establish a connection to the update server.", "Update Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Application.Exit()
+                    Return String.Empty
                 End If
                 If mResponse.Html.Contains(".exe") Then Return mResponse.Html
 
@@ -75,6 +76,7 @@ Public Class Form1
             .Active = True
             .AutoDelete = True
             .URL = GetUrl()
+            If String.IsNullOrEmpty(.URL) Then Exit Sub
             .OutputPath = Application.StartupPath
             .OutputFilename = Path.GetFileName(Url)
         End With

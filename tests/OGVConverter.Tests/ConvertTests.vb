@@ -76,6 +76,8 @@ Public Class ConvertTests
             Assert.StartsWith("Converting...", AwaitStatus(Form, Function(Status) Status.StartsWith("Converting...")))
             Form.tsbCancel.PerformClick()
             Assert.Equal("Your conversion has been canceled.", AwaitStatus(Form, Function(Status) Status.EndsWith("canceled.")))
+            Assert.True(Form.tsbConvert.Enabled)
+            Assert.False(Form.tsbCancel.Enabled)
         End Using
     End Sub
 

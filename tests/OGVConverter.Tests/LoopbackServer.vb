@@ -2,7 +2,8 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>
-''' An HttpListener on 127.0.0.1 that answers every request with the same status, type and body.
+''' An HttpListener on 127.0.0.1 that answers every request with the same status, type and body,
+''' with its length or, when SendLength is False, chunked with none.
 ''' </summary>
 Friend Class LoopbackServer
     Implements IDisposable
@@ -10,7 +11,7 @@ Friend Class LoopbackServer
     Public ReadOnly Url As String
     Private ReadOnly Listener As New HttpListener
 
-    Public Sub New(ByVal StatusCode As Integer, ByVal ContentType As String, ByVal Body As Byte())
+    Public Sub New(ByVal StatusCode As Integer, ByVal ContentType As String, ByVal Body As Byte(), Optional ByVal SendLength As Boolean = True)
         Url = String.Format("http://127.0.0.1:{0}/", FreePort())
         Listener.Prefixes.Add(Url)
         Listener.Start()
@@ -22,7 +23,7 @@ Friend Class LoopbackServer
                         With Context.Response
                             .StatusCode = StatusCode
                             .ContentType = ContentType
-                            .ContentLength64 = Body.Length
+                            If SendLength Then .ContentLength64 = Body.Length
                             .OutputStream.Write(Body, 0, Body.Length)
                             .Close()
                         End With

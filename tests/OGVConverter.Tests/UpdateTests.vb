@@ -41,25 +41,39 @@ Public Class UpdateTests
         End Using
     End Sub
 
+    Private Function NewDownload(ByVal Url As String, ByVal Folder As String, ByVal Statuses As List(Of Updater.FileDownload.StatusID)) As Updater.FileDownload
+        NewDownload = New Updater.FileDownload(0) With {.Active = True, .AutoDelete = True, .URL = Url, .OutputPath = Folder, .OutputFilename = "download.txt"}
+        AddHandler NewDownload.Status, Sub(Sender, Id) Statuses.Add(Id)
+    End Function
+
     <Fact>
     Public Sub DownloadSavesTheServedBytes()
         Dim Bytes As Byte() = {77, 90, 0, 1, 2, 3}
         Dim Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Dim Statuses As New List(Of Updater.FileDownload.StatusID)
-        Using Server As New LoopbackServer(200, "application/x-msdos-program", Bytes)
-            Dim Download As New Updater.FileDownload(0)
-            With Download
-                .Active = True
-                .AutoDelete = True
-                .URL = Server.Url
-                .OutputPath = Folder
-                .OutputFilename = "download.txt"
-            End With
-            AddHandler Download.Status, Sub(Sender, Id) Statuses.Add(Id)
-            Download.Download()
+        Using Server As New LoopbackServer(200, "application/x-msdos-program; charset=binary", Bytes)
+            NewDownload(Server.Url, Folder, Statuses).Download()
             Assert.Contains(Updater.FileDownload.StatusID.COMPLETED, Statuses)
-            Assert.Equal(Bytes, File.ReadAllBytes(Download.FullOutputPath))
+            Assert.Equal(Bytes, File.ReadAllBytes(Path.Combine(Folder, "download.txt.x-msdos-program")))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DownloadReportsACancelOrAFailureAlone()
+        Dim Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim Statuses As New List(Of Updater.FileDownload.StatusID)
+        Using Server As New LoopbackServer(200, "application/x-msdos-program", {77, 90, 0, 1}, False)
+            Dim Download As Updater.FileDownload = NewDownload(Server.Url, Folder, Statuses)
+            AddHandler Download.Status, Sub(Sender, Id) If Id = Updater.FileDownload.StatusID.DOWNLOADING Then Sender.Active = False
+            Download.Download()
+            Assert.Equal("DOWNLOADING CANCELED", String.Join(" ", Statuses))
+            Assert.Empty(Directory.GetFiles(Folder))
+        End Using
+        Statuses.Clear()
+        Dim Refused As Updater.FileDownload = NewDownload(String.Format("http://127.0.0.1:{0}/", LoopbackServer.FreePort()), Folder, Statuses)
+        Refused.Download()
+        Assert.Equal("FAILED", String.Join(" ", Statuses))
+        Assert.False(Refused.Active)
     End Sub
 
 End Class
