@@ -48,10 +48,9 @@ Public Class FileDownload
 
     Public Sub Download()
         Dim Request As HttpWebRequest = DirectCast(WebRequest.Create(URL), HttpWebRequest)
-        Dim Bcount As Integer
+        Dim ByteCount As Integer
 
         If IsNothing(Cookies) Then
-            Cookies = Nothing
             Cookies = New CookieContainer
         End If
 
@@ -75,8 +74,6 @@ Public Class FileDownload
                 FullOutputPath = String.Format("{0}\{1}.{2}", OutputPath, OutputFilename, OutputExt)
                 If AutoDelete Then File.Delete(FullOutputPath)
                 Dim Stream As Stream = Response.GetResponseStream
-                Dim CurrentBytes(1024) As Byte
-                Dim CurrentIndex As Integer = 0
 
                 If IsNothing(Response) Then
                     RaiseEvent Status(Me, StatusID.FAILED)
@@ -86,32 +83,31 @@ Public Class FileDownload
 
                 Using FStream As New FileStream(FullOutputPath, FileMode.Create)
                     Dim ContentLength As Integer = CInt(Response.ContentLength)
-                    Dim BSize As Integer = 4096
-                    Dim BufferBytes(BSize) As Byte
+                    Dim BufferSize As Integer = 4096
+                    Dim BufferBytes(BufferSize) As Byte
                     RaiseEvent Status(Me, StatusID.DOWNLOADING)
 
-                    Dim BloadPaused As Boolean = False
-                    Dim BloadCanceled As Boolean = False
+                    Dim Canceled As Boolean = False
                     Dim BytesRead As Integer = 0
 
-                    BytesRead = Stream.Read(BufferBytes, 0, BSize)
+                    BytesRead = Stream.Read(BufferBytes, 0, BufferSize)
                     While BytesRead > 0
                         If Active = False Then
                             RaiseEvent ProgressChanged(Me, 0)
                             RaiseEvent Status(Me, StatusID.CANCELED)
-                            BloadCanceled = True
+                            Canceled = True
                             Exit While
                         End If
 
                         FStream.Write(BufferBytes, 0, BytesRead)
-                        Bcount += BytesRead
-                        BytesRead = Stream.Read(BufferBytes, 0, BSize)
-                        If ContentLength > 0 Then RaiseEvent ProgressChanged(Me, CInt(Bcount / ContentLength * 100))
+                        ByteCount += BytesRead
+                        BytesRead = Stream.Read(BufferBytes, 0, BufferSize)
+                        If ContentLength > 0 Then RaiseEvent ProgressChanged(Me, CInt(ByteCount / ContentLength * 100))
                     End While
                     FStream.Close()
                     Response.Close()
-                    If Not BloadCanceled AndAlso Bcount >= ContentLength Then RaiseEvent Status(Me, StatusID.COMPLETED)
-                    If BloadCanceled Then File.Delete(FullOutputPath)
+                    If Not Canceled AndAlso ByteCount >= ContentLength Then RaiseEvent Status(Me, StatusID.COMPLETED)
+                    If Canceled Then File.Delete(FullOutputPath)
 
                 End Using
 

@@ -4,8 +4,8 @@ Public Class Form1
     Dim Url As String = "http://updates.example/apps/ogvconverter/download.txt"
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim tHread As New Threading.Thread(AddressOf Me.DownloadFile)
-        With tHread
+        Dim DownloadThread As New Threading.Thread(AddressOf Me.DownloadFile)
+        With DownloadThread
             .IsBackground = True
             .Priority = Threading.ThreadPriority.BelowNormal
             .Start()
@@ -32,10 +32,10 @@ Public Class Form1
                     lblStatus.Text = "Downloading the latest update..."
                 Case FileDownload.StatusID.COMPLETED
                     lblStatus.Text = "Successfully downloaded the update."
-                    Dim DL As String = String.Format("{0}/{1}.exe", Application.StartupPath, "OGV Converter")
-                    If File.Exists(DL) Then File.Delete(DL)
-                    Rename(Sender.FullOutputPath, DL)
-                    Process.Start(DL)
+                    Dim ConverterPath As String = String.Format("{0}/{1}.exe", Application.StartupPath, "OGV Converter")
+                    If File.Exists(ConverterPath) Then File.Delete(ConverterPath)
+                    Rename(Sender.FullOutputPath, ConverterPath)
+                    Process.Start(ConverterPath)
                     Application.Exit()
 
             End Select
@@ -54,13 +54,13 @@ Public Class Form1
                     .TimeOut = 40000
                 End With
 
-                Dim mResponse As Utility.Http.HttpResponse = Http.GetResponse(Utility.Http.Verb.GET, Url, Nothing, Nothing)
-                If Not IsNothing(mResponse.Error) Then
+                Dim Response As Utility.Http.HttpResponse = Http.GetResponse(Utility.Http.Verb.GET, Url, Nothing, Nothing)
+                If Not IsNothing(Response.Error) Then
                     MessageBox.Show("Failed to establish a connection to the update server.", "Update Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Application.Exit()
                     Return String.Empty
                 End If
-                If mResponse.Html.Contains(".exe") Then Return mResponse.Html
+                If Response.Html.Contains(".exe") Then Return Response.Html
 
             End Using
 
@@ -71,8 +71,8 @@ Public Class Form1
     End Function
 
     Private Sub DownloadFile()
-        Dim D_1 As New FileDownload(0)
-        With D_1
+        Dim Downloader As New FileDownload(0)
+        With Downloader
             .Active = True
             .AutoDelete = True
             .URL = GetUrl()
@@ -80,9 +80,9 @@ Public Class Form1
             .OutputPath = Application.StartupPath
             .OutputFilename = Path.GetFileName(Url)
         End With
-        AddHandler D_1.ProgressChanged, AddressOf ProgressChanged
-        AddHandler D_1.Status, AddressOf StatusChanged
-        D_1.Download()
+        AddHandler Downloader.ProgressChanged, AddressOf ProgressChanged
+        AddHandler Downloader.Status, AddressOf StatusChanged
+        Downloader.Download()
 
     End Sub
 
