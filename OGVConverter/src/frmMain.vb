@@ -60,7 +60,7 @@ Public Class frmMain
     ''' Populates the comboBox with all formats.
     ''' </summary>
     ''' <param name="OnlyOGV">True if we only want the OGV option. For converting to OGV.</param>
-    Private Sub PopulateFormats(ByVal [OnlyOGV] As Boolean)
+    Private Sub PopulateFormats(ByVal OnlyOGV As Boolean)
 
         cmbConvertFormat.Items.Clear()
         For Each Format As String In Convert.GetAvailableFormats
@@ -100,7 +100,7 @@ Public Class frmMain
         ' StatusChanged can arrive off the UI thread, so the call is re-sent to the form's thread
         ' before any control is touched.
         If Me.InvokeRequired Then
-            [Invoke](New _Convert_StatusChanged(AddressOf Convert_StatusChanged), Sender, Status, Kbs)
+            Invoke(New _Convert_StatusChanged(AddressOf Convert_StatusChanged), Sender, Status, Kbs)
         Else
 
             Select Case Status
@@ -142,7 +142,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Until an input file is picked, the list holds only the OGV choice.
         cmbConvertFormat.Items.Add("OGV Video")
         cmbConvertFormat.SelectedIndex = 0
@@ -166,8 +166,8 @@ Public Class frmMain
     Private Sub tsbConvert_Click(sender As Object, e As EventArgs)
         If String.IsNullOrEmpty(txtInputFile.Text) OrElse String.IsNullOrEmpty(txtOutputFolder.Text) Then Exit Sub
         Dim InputFile As String = txtInputFile.Text, OutputFolder As String = txtOutputFolder.Text, Type As FileConvert.Convert_Type = ConvertType
-        Dim tHread As New Threading.Thread(Sub() Convert.ConvertFile(InputFile, OutputFolder, Type))
-        With tHread
+        Dim ConvertThread As New Threading.Thread(Sub() Convert.ConvertFile(InputFile, OutputFolder, Type))
+        With ConvertThread
             .IsBackground = True
             .Start()
         End With
